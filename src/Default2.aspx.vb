@@ -257,7 +257,7 @@ Partial Class Default2
 
             ' Server.Transfer ends this request, so everything after this If runs only when a
             ' student row was found.
-            Server.Transfer("Default2.aspx")
+            Server.Transfer("Default.aspx")
         End If
 
         Dim SQLConnection0 As New OleDbConnection(ConnectString)
