@@ -2,7 +2,6 @@
 ' registry serves. Only the members that the site calls: series declared in markup, looked up
 ' by name and bound to x and y values, each drawn as a plain inline SVG line with its legend text.
 Imports System.Collections.ObjectModel
-Imports System.Web.UI.WebControls
 
 Namespace System.Web.UI.DataVisualization.Charting
 

@@ -2,7 +2,6 @@
 ' Access engine behind Microsoft.ACE.OLEDB.12.0, which is not on this machine. Only the members
 ' that the site calls; the work is handed on to SQLite through Mono.Data.Sqlite. Compiled into
 ' App, where Visual Basic takes these classes over Mono's of the same names.
-Imports System.Text.RegularExpressions
 Imports Mono.Data.Sqlite
 
 Namespace System.Data.OleDb
