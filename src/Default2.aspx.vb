@@ -528,7 +528,7 @@ Partial Class Default2
     ''' Applies the same rearrangement as the student name in Page_Load, with 5 in place of 9. Texts
     ''' of 5 characters or fewer pass through unchanged, and the column count lies between 5 and 9.
     ''' </summary>
-    Private Function showmyname(ztxt As String) As String
+    Public Shared Function showmyname(ztxt As String) As String
         Dim zlen As Integer = 5
         Dim zResult As String = ""
         If ztxt.Length <= zlen Then

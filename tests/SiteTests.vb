@@ -49,6 +49,16 @@ Public Class SiteTests
         Return output
     End Function
 
+    ' Clicks a print button on the report and reads the PDF's text back with pdftotext.
+    Function PrintedText(button As String) As String
+        Dim response = Post("Default2.aspx", button)
+        Assert.Equal("application/pdf", response.Content.Headers.ContentType.MediaType)
+        Dim pdf = Path.GetTempFileName()
+        File.WriteAllBytes(pdf, response.Content.ReadAsByteArrayAsync().Result)
+        Dim run = Process.Start(New ProcessStartInfo("pdftotext", {pdf, "-"}) With {.RedirectStandardOutput = True})
+        Return run.StandardOutput.ReadToEnd()
+    End Function
+
     <Fact>
     Sub SignInStoresTheFieldsAndOpensTheReport()
         Dim response = SignIn("10001", "15032555")
@@ -106,6 +116,27 @@ Public Class SiteTests
         Assert.Contains($"[@{shown + 1}]", Label("Label3"))
         Assert.Equal(shown + 1, CInt(Sqlite("SELECT xTimes FROM student WHERE ID = '10001'")))
         Assert.Equal(grade3 + 1, CInt(Sqlite("SELECT RecStatus3 FROM Telroren_Sollavia")))
+    End Sub
+
+    <Fact>
+    Sub Report1PrintsTheGradeRecordWithEverySubject()
+        SignIn("10002", "02112557")
+        Dim text = PrintedText("Report1")
+        Assert.Contains("หมายเลขประจำตัว 10002 ชื่อ-สกุล นามสั้น", text)
+        For Each line In {"ท21101", "ยไษภาาท", "ค21101", "ว21101", "ศ21101"}
+            Assert.Contains(line, text)
+        Next
+    End Sub
+
+    <Fact>
+    Sub Report2PrintsOnlyTheFailedSubjects()
+        SignIn("10002", "02112557")
+        Dim text = PrintedText("Report2")
+        Assert.Contains("รายวิชาที่ไม่ผ่าน นามสั้น ชั้นมัธยมศึกษาปีที่ 1/1", text)
+        Assert.Contains("ค21101", text)
+        Assert.Contains("ว21101", text)
+        Assert.DoesNotContain("ท21101", text)
+        Assert.DoesNotContain("ศ21101", text)
     End Sub
 
     <Fact>

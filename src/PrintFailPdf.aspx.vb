@@ -1,0 +1,19 @@
+Partial Class PrintFailPdf
+    Inherits System.Web.UI.Page
+
+    ''' <summary>
+    ''' The failed subjects as PDF: school, student and class, the subjects graded 0, ร, มผ or มส,
+    ''' and a line for the student's signature.
+    ''' </summary>
+    Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        Dim zTable As DataTable = GradePdf.Subjects(Session("StudID"))
+        For Each zRowS As DataRow In zTable.Select()
+            Dim Zx As String = zRowS("เกรด").ToString
+            If Not (Zx = "0" Or Zx = "ร" Or Zx = "มผ" Or Zx = "มส") Then
+                zRowS.Delete()
+            End If
+        Next
+        zTable.AcceptChanges()
+        GradePdf.Send(Response, {Session("SchlName"), "รายวิชาที่ไม่ผ่าน " & Session("PrintSNameF")}, zTable, "ลงชื่อ ........................ นักเรียน (" & Session("PrintSNameX") & ")")
+    End Sub
+End Class
