@@ -28,7 +28,7 @@ Partial Class Default2
 
         Dim zITEM As String = ""
         Dim Path As String = Server.MapPath("~/Config.txt")
-        Dim fs As New System.IO.FileStream(Path, System.IO.FileMode.Open)
+        Dim fs As New System.IO.FileStream(Path, System.IO.FileMode.Open, System.IO.FileAccess.Read)
         Dim sc As New System.IO.StreamReader(fs)
         Dim zi As Long = 0
         Dim zReadLinX As String = sc.ReadLine()
@@ -215,9 +215,9 @@ Partial Class Default2
             Session("PrintSNameX") = zNAMEX2
             Session("PrintSNameF") = zNAMEX2 & "  ชั้นมัธยมศึกษาปีที่ " & myDs.Tables("student").Rows(0)("xYearth").ToString & "/" & myDs.Tables("student").Rows(0)("xROOM").ToString
 
-            ' The view count xTimes is shown incremented in Label3 and written back by this
-            ' statement near the end of the method, after all reads have finished.
-            zNAMEX = "update [student] set xTimes = " & (myDs.Tables("student").Rows(0)("xTimes") + 1).ToString & " where [id] = ?"
+            ' The view count xTimes is shown incremented in Label3 and raised by one in the table by
+            ' this statement near the end of the method, after all reads have finished.
+            zNAMEX = "update [student] set xTimes = xTimes + 1 where [id] = ?"
 
             Label4.Text = myDs.Tables("student").Rows(0)("xUnitA").ToString
             Label5.Text = myDs.Tables("student").Rows(0)("xPassA").ToString
@@ -272,7 +272,7 @@ Partial Class Default2
         myadp.Fill(myDs0, "telroren")
         Label2.Text = "ระเบียนผลการเรียนภาคเรียนที่ " & myDs0.Tables("telroren").Rows(0)("xTerm").ToString & "  ปีการศึกษา " & myDs0.Tables("telroren").Rows(0)("xEDBE").ToString
 
-        zSchlName = "update [Telroren_Sollavia] set RecStatus" & myDs.Tables("student").Rows(0)("xYearth").ToString & " = " & (myDs0.Tables("telroren").Rows(0)("RecStatus") + 1).ToString
+        zSchlName = "update [Telroren_Sollavia] set RecStatus" & myDs.Tables("student").Rows(0)("xYearth").ToString & " = RecStatus" & myDs.Tables("student").Rows(0)("xYearth").ToString & " + 1"
         myDs0 = Nothing
 
         SQLConnection0.Close()
