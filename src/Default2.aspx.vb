@@ -16,32 +16,32 @@ Partial Class Default2
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
         Dim StudId As String = Session("UserID")
-        Dim BirtHday As String = Session("UserPW")
+        Dim Birthday As String = Session("UserPW")
 
-        Dim zSchlName As String = ""
+        Dim zGradeCountSql As String = ""
 
-        Dim zNAMEX As String = ""
+        Dim zStudentCountSql As String = ""
 
         '-----------------------------------
-        Dim zRankP As Boolean = False
-        Dim zRankQ As Boolean = False
+        Dim zShowRank As Boolean = False
+        Dim zShowPrint As Boolean = False
 
-        Dim zITEM As String = ""
+        Dim zGpaTermSql As String = ""
         Dim Path As String = Server.MapPath("~/Config.txt")
         Dim fs As New System.IO.FileStream(Path, System.IO.FileMode.Open, System.IO.FileAccess.Read)
         Dim sc As New System.IO.StreamReader(fs)
         Dim zi As Long = 0
-        Dim zReadLinX As String = sc.ReadLine()
-        If zReadLinX = Nothing Then
+        Dim zConfigLine As String = sc.ReadLine()
+        If zConfigLine = Nothing Then
         Else
-            If zReadLinX = "RANK=1" Then
-                zRankP = True
+            If zConfigLine = "RANK=1" Then
+                zShowRank = True
             End If
-            zReadLinX = sc.ReadLine()
-            If zReadLinX = Nothing Then
+            zConfigLine = sc.ReadLine()
+            If zConfigLine = Nothing Then
             Else
-                If zReadLinX = "PRINT=1" Then
-                    zRankQ = True
+                If zConfigLine = "PRINT=1" Then
+                    zShowPrint = True
                 End If
             End If
         End If
@@ -50,10 +50,10 @@ Partial Class Default2
 
         ' Session lifetime in minutes.
         Session.Timeout = 10
-        Dim ztxtPassx As String = "YOUR_DB_PASSWORD"
+        Dim zDbPassword As String = "YOUR_DB_PASSWORD"
 
         Dim zPath = Server.MapPath("~/semesterweb.accdb")
-        Dim ConnectString As String = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & zPath & ";Jet OLEDB:Database Password=" & ztxtPassx & ";Persist Security Info=False"
+        Dim ConnectString As String = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & zPath & ";Jet OLEDB:Database Password=" & zDbPassword & ";Persist Security Info=False"
 
 
         Dim myadp As OleDbDataAdapter
@@ -97,7 +97,7 @@ Partial Class Default2
                  & " FROM [student] where [id] = ? and BIRTHDAY = ?"
         myadp = New OleDbDataAdapter(SQLsearch, SQLConnection1)
         myadp.SelectCommand.Parameters.AddWithValue("@id", If(StudId, ""))
-        myadp.SelectCommand.Parameters.AddWithValue("@birthday", If(BirtHday, ""))
+        myadp.SelectCommand.Parameters.AddWithValue("@birthday", If(Birthday, ""))
         myDs = New DataSet
 
         myadp.Fill(myDs, "student")
@@ -217,7 +217,7 @@ Partial Class Default2
 
             ' The view count xTimes is shown incremented in Label3 and raised by one in the table by
             ' this statement near the end of the method, after all reads have finished.
-            zNAMEX = "update [student] set xTimes = xTimes + 1 where [id] = ?"
+            zStudentCountSql = "update [student] set xTimes = xTimes + 1 where [id] = ?"
 
             Label4.Text = myDs.Tables("student").Rows(0)("xUnitA").ToString
             Label5.Text = myDs.Tables("student").Rows(0)("xPassA").ToString
@@ -228,14 +228,14 @@ Partial Class Default2
 
             Label10.Text = myDs.Tables("student").Rows(0)("xGPA").ToString
 
-            If zRankP = True Then
+            If zShowRank = True Then
                 Label11.Text = myDs.Tables("student").Rows(0)("LRank").ToString & "/" & myDs.Tables("student").Rows(0)("CRank").ToString
             Else
                 Label11.Text = digitstar(CInt(myDs.Tables("student").Rows(0)("LRank"))) & "/" & digitstar(CInt(myDs.Tables("student").Rows(0)("CRank")))
 
             End If
 
-            If zRankQ = True Then
+            If zShowPrint = True Then
                 Report1.Visible = True
             Else
                 Report1.Visible = False
@@ -245,7 +245,7 @@ Partial Class Default2
 
             ' Grade-level average GPAs are looked up by the same xYearth value, matched against
             ' Mo.
-            zITEM = "SELECT * FROM [GPA6Term] where Mo = '" & myDs.Tables("student").Rows(0)("xYearth").ToString & "'"
+            zGpaTermSql = "SELECT * FROM [GPA6Term] where Mo = '" & myDs.Tables("student").Rows(0)("xYearth").ToString & "'"
 
         Else
             myDs = Nothing
@@ -272,7 +272,7 @@ Partial Class Default2
         myadp.Fill(myDs0, "telroren")
         Label2.Text = "ระเบียนผลการเรียนภาคเรียนที่ " & myDs0.Tables("telroren").Rows(0)("xTerm").ToString & "  ปีการศึกษา " & myDs0.Tables("telroren").Rows(0)("xEDBE").ToString
 
-        zSchlName = "update [Telroren_Sollavia] set RecStatus" & myDs.Tables("student").Rows(0)("xYearth").ToString & " = RecStatus" & myDs.Tables("student").Rows(0)("xYearth").ToString & " + 1"
+        zGradeCountSql = "update [Telroren_Sollavia] set RecStatus" & myDs.Tables("student").Rows(0)("xYearth").ToString & " = RecStatus" & myDs.Tables("student").Rows(0)("xYearth").ToString & " + 1"
         myDs0 = Nothing
 
         SQLConnection0.Close()
@@ -300,13 +300,13 @@ Partial Class Default2
         GridView1.Visible = True
 
 
-        Dim Zx As String
+        Dim zGrade As String
         ' Report2 appears only when printing is enabled and at least one grade is 0, ร, มผ or มส.
         ' The loop stops at the first such row.
         For Each zRowS In myDs2.Tables(0).Rows
-            Zx = zRowS("เกรด").ToString
+            zGrade = zRowS("เกรด").ToString
             'ไม่ผ่าน	
-            If (Zx = "0" Or Zx = "ร" Or Zx = "มผ" Or Zx = "มส" Or Zx Is Nothing) And zRankQ = True Then
+            If (zGrade = "0" Or zGrade = "ร" Or zGrade = "มผ" Or zGrade = "มส" Or zGrade Is Nothing) And zShowPrint = True Then
                 Report2.Visible = True
                 Exit For
             End If
@@ -322,7 +322,7 @@ Partial Class Default2
 
         ' An update failure replaces the student line in Label3 with the error message instead of
         ' stopping the page.
-        Dim zcmd1 As New OleDbCommand(zSchlName, zconn1)
+        Dim zcmd1 As New OleDbCommand(zGradeCountSql, zconn1)
         Try
             zcmd1.ExecuteNonQuery()
         Catch ex As Exception
@@ -333,7 +333,7 @@ Partial Class Default2
         Dim zconn2 As New OleDbConnection(ConnectString)
         zconn2.Open()
 
-        Dim zcmd2 As New OleDbCommand(zNAMEX, zconn2)
+        Dim zcmd2 As New OleDbCommand(zStudentCountSql, zconn2)
         zcmd2.Parameters.AddWithValue("@id", If(StudId, ""))
 
         Try
@@ -346,7 +346,7 @@ Partial Class Default2
         '----------------------------------------- GPA
         Dim cn1 As New OleDbConnection(ConnectString)
 
-        myadp = New OleDbDataAdapter(zITEM, cn1)
+        myadp = New OleDbDataAdapter(zGpaTermSql, cn1)
         Dim myds1 As DataSet = New DataSet
         myadp.Fill(myds1, "GPA6Term")
 

@@ -8,8 +8,8 @@ Partial Class PrintFailPdf
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim zTable As DataTable = GradePdf.Subjects(Session("StudID"))
         For Each zRowS As DataRow In zTable.Select()
-            Dim Zx As String = zRowS("เกรด").ToString
-            If Not (Zx = "0" Or Zx = "ร" Or Zx = "มผ" Or Zx = "มส") Then
+            Dim zGrade As String = zRowS("เกรด").ToString
+            If Not (zGrade = "0" Or zGrade = "ร" Or zGrade = "มผ" Or zGrade = "มส") Then
                 zRowS.Delete()
             End If
         Next
