@@ -30,7 +30,6 @@ Partial Class Default2
         Dim Path As String = Server.MapPath("~/Config.txt")
         Dim fs As New System.IO.FileStream(Path, System.IO.FileMode.Open, System.IO.FileAccess.Read)
         Dim sc As New System.IO.StreamReader(fs)
-        Dim zi As Long = 0
         Dim zConfigLine As String = sc.ReadLine()
         If zConfigLine = Nothing Then
         Else
@@ -112,9 +111,9 @@ Partial Class Default2
             If zNAMEX1.Length <= zLenST Then
                 zNAMEX2 = zNAMEX1
             Else
-                Dim vlen, vlenZ1, vlenZ2, n1, n2, i, j, k, m As Integer
+                Dim vlen, vlenZ1, n1, n2, i, j, k, m As Integer
                 Dim vChar As Char
-                Dim vString1, vString11, vString2, vString22 As String
+                Dim vString1, vString11, vString2 As String
                 Dim AryChar(,) As String
 
                 vString1 = zNAMEX1
@@ -326,7 +325,7 @@ Partial Class Default2
         Try
             zcmd1.ExecuteNonQuery()
         Catch ex As Exception
-            Label3.Text = ex.Message.ToString
+            Label3.Text = ex.Message
         End Try
         zconn1.Close()
 
@@ -339,7 +338,7 @@ Partial Class Default2
         Try
             zcmd2.ExecuteNonQuery()
         Catch ex As Exception
-            Label3.Text = ex.Message.ToString
+            Label3.Text = ex.Message
         End Try
         zconn2.Close()
 
@@ -529,14 +528,13 @@ Partial Class Default2
     ''' of 5 characters or fewer pass through unchanged, and the column count lies between 5 and 9.
     ''' </summary>
     Public Shared Function showmyname(ztxt As String) As String
-        Dim zlen As Integer = 5
         Dim zResult As String = ""
-        If ztxt.Length <= zlen Then
+        If ztxt.Length <= zmaxch Then
             zResult = ztxt
         Else
             Dim n1, n2, i, j, k, m As Integer
             Dim vChar As Char
-            Dim vString1, vString11, vString2, vString22 As String
+            Dim vString1, vString11, vString2 As String
             Dim AryChar(,) As String
             Dim vlen As Integer
             Dim vlenZ As Integer
@@ -571,7 +569,7 @@ Partial Class Default2
                 n1 = n1 + Asc(ztxt.Substring(i - 1, 1))
             Next
 
-            n2 = n1 Mod zlen + zlen
+            n2 = n1 Mod zmaxch + zmaxch
             vlenZ = 0
 
             If vlen Mod n2 > 0 Then
